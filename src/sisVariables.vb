@@ -1,0 +1,7 @@
+''' <summary>
+''' Declares no members, so it holds no shared state.
+''' </summary>
+Public Class sisVariables
+
+   
+End Class

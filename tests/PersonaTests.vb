@@ -20,6 +20,14 @@ Public Class PersonaTests
         Return cmd
     End Function
 
+    Private Shared Function ComandoInsertar(p As Persona) As OdbcCommand
+        Dim cmd As New OdbcCommand("call pa_Insert_Persona_dni(?,0,?,?,?,?)")
+        For Each valor In {CStr(p.Cia), p.DNI, p.ApePaterno, p.ApeMaterno, p.Nombres}
+            cmd.Parameters.AddWithValue("p", valor)
+        Next
+        Return cmd
+    End Function
+
     <Fact>
     Public Sub Registrar_LuegoBuscar()
         Dim bl As New PersonaBL
@@ -46,11 +54,7 @@ Public Class PersonaTests
 
     <Fact>
     Public Sub BaseDatos_ConsultasPorTextoYPorComando()
-        Dim cmd As New OdbcCommand("call pa_Insert_Persona_dni(?,0,?,'Paz','Soldan',?)")
-        cmd.Parameters.AddWithValue("cia", Cia)
-        cmd.Parameters.AddWithValue("dni", NuevaPersona("90000003", "").DNI)
-        cmd.Parameters.AddWithValue("nombres", "Ana")
-        Assert.Equal(1, BaseDatos.Execute(cmd))
+        Assert.Equal(1, BaseDatos.Execute(ComandoInsertar(NuevaPersona("90000003", "Ana"))))
         Assert.Equal(0, BaseDatos.Execute("UPDATE persona SET nombres = nombres"))
 
         Using dr = BaseDatos.GetDataReader(ComandoNombres("90000003"))
@@ -82,11 +86,7 @@ Public Class PersonaTests
         Dim p = NuevaPersona("90000004", "Luis")
         For Each confirmar In {False, True}
             Using cn = BaseDatos.GetConnection(), tx = cn.BeginTransaction()
-                Dim cmd As New OdbcCommand("call pa_Insert_Persona_dni(?,0,?,?,?,?)")
-                For Each valor In {CStr(p.Cia), p.DNI, p.ApePaterno, p.ApeMaterno, p.Nombres}
-                    cmd.Parameters.AddWithValue("p", valor)
-                Next
-                Assert.Equal(1, BaseDatos.Execute(cmd, tx))
+                Assert.Equal(1, BaseDatos.Execute(ComandoInsertar(p), tx))
                 If confirmar Then tx.Commit() Else tx.Rollback()
             End Using
             Assert.Equal(confirmar, bl.Select_Persona_by_DNI(p) IsNot Nothing)

@@ -97,8 +97,6 @@ Public Class BaseDatos
 
         ValidCommand(cmd)
 
-        Dim adapter As New OdbcDataAdapter
-        Dim ds As New DataSet
         Dim obj As Object
 
         Using cn As OdbcConnection = GetConnection()
@@ -114,8 +112,6 @@ Public Class BaseDatos
     Public Shared Function GetDataScalar(ByVal instruccionodbc As String) As Object
 
         Dim cmd As New OdbcCommand
-        Dim adapter As New OdbcDataAdapter
-        Dim ds As New DataSet
         Dim obj As Object
 
         Using cn As OdbcConnection = GetConnection()
@@ -152,15 +148,11 @@ Public Class BaseDatos
     ''' closing stay with the caller.
     ''' </summary>
     Public Shared Function Execute(ByVal cmd As OdbcCommand, ByVal transaction As OdbcTransaction) As Integer
-        Dim count As Integer
-
         ValidCommand(cmd)
 
         cmd.Connection = transaction.Connection
         cmd.Transaction = transaction
-        count = cmd.ExecuteNonQuery
-
-        Return count
+        Return cmd.ExecuteNonQuery
     End Function
 
     Public Shared Function Execute(ByVal instruccionodbc As String) As Integer

@@ -59,10 +59,6 @@ Public Class PersonaDAL
 
     Private Function Get_Persona_FromReader(dr As IDataReader) As Persona
         Dim p As New Persona
-        Dim fieldsCount = dr.FieldCount - 1
-        Dim values = New Object(fieldsCount) {}
-        dr.GetValues(values)
-
         ' Only DNI is filled, from the first column. A database null becomes an empty string.
         p.DNI = Convert.ToString(IIf(dr(0) Is DBNull.Value, "", dr(0)))
         Return p
